@@ -12,7 +12,7 @@ Public Class AddLink
     Dim chkurl As String
     Dim lastchecklinkurl As String
     Dim checklinkgo As Boolean
-    Dim listCheck As New Dictionary(Of String, String)
+    Dim listCheck As IDictionary(Of String, String) = New System.Collections.Concurrent.ConcurrentDictionary(Of String, String)
     Dim list As New List(Of String)
 
     ''' <summary>
@@ -67,6 +67,7 @@ Public Class AddLink
                         t1.Resume()
                         t2.Resume()
                         t3.Resume()
+                        Button1.Text = "暂停提取"
                     End If
                 End If
             Else
@@ -90,6 +91,8 @@ Public Class AddLink
                     End If
                     ListView1.Items.Clear()
                     Timer1.Enabled = False
+                    checklinok = False
+                    lastchecklinkurl = ""
                 End If
                 oldchkurl = chkurl
 
@@ -152,21 +155,21 @@ Public Class AddLink
 
             If CheckBox2.Checked = True Then
                 If InStr(v, "/") = 0 Then
-                    ListView1.Items.Add(v)
+                    ListView1.Items.Add(v).SubItems.Add(v1)
                     ListView1.Items(ListView1.Items.Count - 1).Tag = v
                     ' Dictionary.Add throws on a repeated key. That is why a host is added only
                     ' after list.Contains rules it out.
                     If Not (list.Contains(v)) Then
-                        list.Add(v)
                         listCheck.Add(v, "")
+                        list.Add(v)
                     End If
                 End If
             Else
-                ListView1.Items.Add(v)
+                ListView1.Items.Add(v).SubItems.Add(v1)
                 ListView1.Items(ListView1.Items.Count - 1).Tag = v
                 If Not (list.Contains(v)) Then
-                    list.Add(v)
                     listCheck.Add(v, "")
+                    list.Add(v)
                 End If
             End If
             ' Keeps the form responsive and lets a pause click set checklinkgo to False.
@@ -193,14 +196,15 @@ Public Class AddLink
     Private Sub BackgroundProcessCheck()
         Dim lk As New Links
         Dim k As String
+        lk.Url = chkurl
 
         While True
             For i As Integer = 0 To list.Count - 1
                 k = list(i)
-                If listCheck(k) = "" Then
-                    listCheck(k) = IIf(lk.CheckLinkDetail("http://" + k) = "", "no", "ok")
-
+                If k <> "" AndAlso listCheck(k) = "" Then
                     SetCheck(k, IIf(lk.CheckLinkDetail("http://" + k) = "", "no", "ok"))
+
+                    listCheck(k) = IIf(lk.CheckLinkDetail("http://" + k) = "", "no", "ok")
                 End If
             Next
         End While

@@ -1,0 +1,118 @@
+''' <summary>
+''' The extraction jobs of AddLink, on the sample sites that the web stand-in serves.
+''' </summary>
+<TestFixture>
+Public Class WebTests
+
+    <OneTimeSetUp>
+    Public Sub StartWebStub()
+        Dim port As Integer = WebStub.Start(0, IO.Path.Combine(TestContext.CurrentContext.TestDirectory, "../../../../../stubs/sites"))
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:" + CStr(port))
+    End Sub
+
+    <SetUp>
+    Public Sub SetUp()
+        Free.db_do("delete from links")
+        CloseMessages()
+    End Sub
+
+    <TearDown>
+    Public Sub TearDown()
+        CloseForms()
+    End Sub
+
+    ''' <summary>Opens AddLink for www.mysite.com, in search-engine mode where asked.</summary>
+    Private Function Open(ByVal search As Boolean, ByVal check As Boolean) As Free.AddLink
+        Dim f As Free.AddLink = OpenAddLink("www.mysite.com")
+        f.ComboBox1.Text = "www.mysite.com"
+        f.RadioButton2.Checked = search
+        f.CheckBox3.Checked = check
+        Return f
+    End Function
+
+    <Test>
+    Public Sub HomePageListsItsOutboundLinksAndSubdomainsOnlyWhenAsked()
+        Dim f As Free.AddLink = Open(False, False)
+        f.Button1.PerformClick()
+        WaitFor(Function() Messages.Count = 1)
+        Assert.AreEqual({"www.friend-a.com 朋友甲", "friend-b.net 朋友乙", "www.friend-c.org/news 朋友丙"}, Rows(f.ListView1, False))
+
+        f.CheckBox1.Checked = True
+        f.Button1.PerformClick()
+        WaitFor(Function() Messages.Count = 2)
+        Assert.AreEqual({"提取完毕！", "提取完毕！"}, Messages)
+        Assert.AreEqual("blog.mysite.com 博客", Rows(f.ListView1, False)(3))
+        Assert.AreEqual(4, f.ListView1.Items.Count)
+    End Sub
+
+    <Test>
+    Public Sub HomePageCheckMarksWhoLinksBackAndPausesAndResumes()
+        Dim f As Free.AddLink = Open(False, True)
+        f.Button1.PerformClick()
+        Assert.AreEqual("暂停提取", f.Button1.Text)
+        f.Button1.PerformClick()
+        Assert.AreEqual("开始提取", f.Button1.Text)
+        f.Button1.PerformClick()
+        Assert.AreEqual("暂停提取", f.Button1.Text)
+        WaitFor(Function() Messages.Count = 1)
+        Assert.AreEqual({"www.friend-a.com ok", "friend-b.net no", "www.friend-c.org/news ok"}, Rows(f.ListView1, True))
+        Assert.AreEqual("开始提取", f.Button1.Text)
+    End Sub
+
+    <Test>
+    Public Sub SearchEngineListingIsWalkedPageByPageAndPausesAndResumes()
+        Dim f As Free.AddLink = Open(True, False)
+        f.Button1.PerformClick()
+        WaitFor(Function() Messages.Count = 1)
+        Assert.AreEqual({"blog.mysite.com 我的博客", "friend-e.cn/friends.html 朋友戊", "www.friend-a.com 朋友甲", "www.friend-c.org/news 朋友丙新闻", "www.friend-d.com 朋友丁"}, Rows(f.ListView1, False))
+
+        ' A second run, with inner pages left out, is paused at its first row: it must wait.
+        f.CheckBox2.Checked = True
+        Dim pause As New Timer With {.Interval = 1}
+        AddHandler pause.Tick, Sub()
+                                   pause.Stop()
+                                   f.Button1.PerformClick()
+                               End Sub
+        pause.Start()
+        Threading.Thread.Sleep(50)
+        f.Button1.PerformClick()
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        WaitFor(Function() sw.ElapsedMilliseconds > 500)
+        Assert.AreEqual(1, Messages.Count)
+        Assert.AreEqual("开始提取", f.Button1.Text)
+        f.Button1.PerformClick()
+        WaitFor(Function() Messages.Count = 2)
+        Assert.AreEqual({"blog.mysite.com 我的博客", "www.friend-a.com 朋友甲", "www.friend-d.com 朋友丁"}, Rows(f.ListView1, False).Distinct())
+    End Sub
+
+    <Test>
+    Public Sub SearchEngineCheckMarksWhoLinksBack()
+        Dim f As Free.AddLink = Open(True, True)
+        f.Button1.PerformClick()
+        WaitFor(Function() Messages.Count = 1)
+        Assert.AreEqual({"提取完毕!"}, Messages)
+        Assert.AreEqual({"blog.mysite.com ok", "friend-e.cn/friends.html no", "www.friend-a.com ok", "www.friend-c.org/news ok", "www.friend-d.com ok"}, Rows(f.ListView1, True))
+    End Sub
+
+    <Test>
+    Public Sub AddAfterASearchEngineRunStoresTheAnchorTexts()
+        Dim f As Free.AddLink = Open(True, False)
+        f.CheckBox2.Checked = True
+        f.Button1.PerformClick()
+        WaitFor(Function() Messages.Count = 1)
+        f.Button3.PerformClick()
+        f.Button5.PerformClick()
+        Assert.AreEqual({"blog.mysite.com 我的博客", "www.friend-a.com 朋友甲", "www.friend-d.com 朋友丁"}, StoredLinks("www.mysite.com"))
+    End Sub
+
+    <Test>
+    Public Sub ASiteThatCanNotBeHadGivesNoRows()
+        Dim f As Free.AddLink = Open(False, True)
+        f.ComboBox1.Text = "www.nosuch-site.com"
+        f.Button1.PerformClick()
+        WaitFor(Function() Messages.Count = 1)
+        Assert.AreEqual(0, f.ListView1.Items.Count)
+        Assert.AreEqual("开始提取", f.Button1.Text)
+    End Sub
+
+End Class
