@@ -3,17 +3,7 @@
 ''' </summary>
 <TestFixture>
 Public Class ProgramTests
-
-    <SetUp>
-    Public Sub SetUp()
-        Free.db_do("delete from links")
-        CloseMessages()
-    End Sub
-
-    <TearDown>
-    Public Sub TearDown()
-        CloseForms()
-    End Sub
+    Inherits FormTests
 
     <Test>
     Public Sub StartOpensForm1WhoseButtonOpensAddLinkWithItsIcons()

@@ -66,3 +66,19 @@ Module Ui
         Free.My.MyProject.Forms.Form1 = Nothing
     End Sub
 End Module
+
+''' <summary>
+''' Each test starts with an empty links table and closes the forms it opened.
+''' </summary>
+Public MustInherit Class FormTests
+    <SetUp>
+    Public Sub SetUp()
+        Free.db_do("delete from links")
+        CloseMessages()
+    End Sub
+
+    <TearDown>
+    Public Sub TearDown()
+        CloseForms()
+    End Sub
+End Class

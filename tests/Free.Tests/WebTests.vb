@@ -3,22 +3,12 @@
 ''' </summary>
 <TestFixture>
 Public Class WebTests
+    Inherits FormTests
 
     <OneTimeSetUp>
     Public Sub StartWebStub()
         Dim port As Integer = WebStub.Start(0, IO.Path.Combine(TestContext.CurrentContext.TestDirectory, "../../../../../stubs/sites"))
         Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:" + CStr(port))
-    End Sub
-
-    <SetUp>
-    Public Sub SetUp()
-        Free.db_do("delete from links")
-        CloseMessages()
-    End Sub
-
-    <TearDown>
-    Public Sub TearDown()
-        CloseForms()
     End Sub
 
     ''' <summary>Opens AddLink for www.mysite.com, in search-engine mode where asked.</summary>
