@@ -18,12 +18,13 @@ Public Module WebStub
     ''' Listens on port (0: any free one) in the background and returns the port.
     ''' </summary>
     Public Function Start(ByVal port As Integer, ByVal folder As String) As Integer
+        Dim root As String = Path.GetFullPath(folder)
         Dim l As New TcpListener(IPAddress.Loopback, port)
         l.Start()
         Dim t As New Threading.Thread(Sub()
                                           Do
                                               Dim c As TcpClient = l.AcceptTcpClient()
-                                              Threading.ThreadPool.QueueUserWorkItem(Sub() Answer(c, Path.GetFullPath(folder)))
+                                              Threading.ThreadPool.QueueUserWorkItem(Sub() Answer(c, root))
                                           Loop
                                       End Sub)
         t.IsBackground = True
