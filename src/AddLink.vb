@@ -28,6 +28,16 @@ Public Class AddLink
                 ' Only a different site resets the lists. Keeping them for the same site is what
                 ' lets the next branch resume.
                 If chkurl <> oldchkurl Then
+                    ' The workers of a paused run for the old site are suspended: they are resumed
+                    ' to be aborted.
+                    If t1 IsNot Nothing AndAlso t1.IsAlive Then
+                        t1.Resume()
+                        t2.Resume()
+                        t3.Resume()
+                        t1.Abort()
+                        t2.Abort()
+                        t3.Abort()
+                    End If
                     listCheck.Clear()
                     list.Clear()
                     ListView1.Items.Clear()
@@ -85,6 +95,13 @@ Public Class AddLink
                 chkurl = ComboBox1.Text.Trim
 
                 If chkurl <> oldchkurl Then
+                    ' The worker of a paused run for the old site is suspended: it is resumed to be
+                    ' aborted.
+                    If tCheck IsNot Nothing Then
+                        tCheck.Resume()
+                        tCheck.Abort()
+                        tCheck = Nothing
+                    End If
                     If oldchkurl <> "" Then
                         list.Clear()
                         listCheck.Clear()
@@ -113,7 +130,8 @@ Public Class AddLink
                 ' lastchecklinkurl holds the listing page where a pause stopped. If it is empty,
                 ' the run starts from the first page.
                 checkwl(chkurl, lastchecklinkurl)
-                Timer1.Enabled = True
+                ' A paused listing is only partly read, so Timer1 waits for the resume.
+                Timer1.Enabled = checklinkgo
 
             Else
                 If CheckBox3.Checked = True Then
@@ -190,8 +208,9 @@ Public Class AddLink
     End Sub
 
     ''' <summary>
-    ''' Loops forever. It ends only through Abort in Timer1_Tick. An empty result from
-    ''' CheckLinkDetail marks the host "no", and anything else marks it "ok".
+    ''' Loops forever. It ends only through Abort, in Timer1_Tick or when a run for another site
+    ''' starts. An empty result from CheckLinkDetail marks the host "no", and anything else marks
+    ''' it "ok".
     ''' </summary>
     Private Sub BackgroundProcessCheck()
         Dim lk As New Links
@@ -211,7 +230,8 @@ Public Class AddLink
     End Sub
 
     ''' <summary>
-    ''' Three copies of this run over the same list. They end only through Abort in Timer2_Tick.
+    ''' Three copies of this run over the same list. They end only through Abort, in Timer2_Tick or
+    ''' when a run for another site starts.
     ''' </summary>
     Private Sub BackgroundProcessCheck1()
         Dim lk As New Links
@@ -220,11 +240,10 @@ Public Class AddLink
         While True
             For i As Integer = 0 To list.Count - 1
                 k = list(i)
-                If listCheck(k) = "" Then
+                If listCheck(k) = "" AndAlso DirectCast(listCheck, System.Collections.Concurrent.ConcurrentDictionary(Of String, String)).TryUpdate(k, "do", "") Then
                     ' Entry states are "" for pending, "do" while one worker checks it, and "ok"
-                    ' once done. Marking "do" first keeps the other two workers from picking up
-                    ' the same entry.
-                    listCheck(k) = "do"
+                    ' once done. TryUpdate marks "do" only while the entry is still "", which keeps
+                    ' the other two workers from picking up the same entry.
 
                     lk.Url = chkurl
                     lk.TryTime = 10

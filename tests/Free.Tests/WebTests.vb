@@ -20,6 +20,24 @@ Public Class WebTests
         Return f
     End Function
 
+    ''' <summary>
+    ''' Clicks 开始提取 and pauses the run before its first row, once a checking worker has had time
+    ''' to start; then waits half a second.
+    ''' </summary>
+    Private Sub StartAndPause(ByVal f As Free.AddLink)
+        Dim pause As New Timer With {.Interval = 1}
+        AddHandler pause.Tick, Sub()
+                                   pause.Stop()
+                                   Threading.Thread.Sleep(100)
+                                   f.Button1.PerformClick()
+                               End Sub
+        pause.Start()
+        Threading.Thread.Sleep(50)
+        f.Button1.PerformClick()
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        WaitFor(Function() sw.ElapsedMilliseconds > 500)
+    End Sub
+
     <Test>
     Public Sub HomePageListsItsOutboundLinksAndSubdomainsOnlyWhenAsked()
         Dim f As Free.AddLink = Open(False, False)
@@ -47,6 +65,17 @@ Public Class WebTests
         WaitFor(Function() Messages.Count = 1)
         Assert.AreEqual({"www.friend-a.com ok", "friend-b.net no", "www.friend-c.org/news ok"}, Rows(f.ListView1, True))
         Assert.AreEqual("开始提取", f.Button1.Text)
+
+        ' A paused run's workers end when a run for another site starts. They are paused while
+        ' they wait for the form to show their icons: Mono can't abort a thread in a download.
+        f.Button1.PerformClick()
+        Threading.Thread.Sleep(500)
+        f.Button1.PerformClick()
+        Dim worker As Threading.Thread = GetType(Free.AddLink).GetField("t1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+        f.ComboBox1.Text = "www.friend-a.com"
+        f.Button1.PerformClick()
+        WaitFor(Function() Messages.Count = 2)
+        Assert.IsTrue(worker.Join(5000))
     End Sub
 
     <Test>
@@ -56,18 +85,9 @@ Public Class WebTests
         WaitFor(Function() Messages.Count = 1)
         Assert.AreEqual({"blog.mysite.com 我的博客", "friend-e.cn/friends.html 朋友戊", "www.friend-a.com 朋友甲", "www.friend-c.org/news 朋友丙新闻", "www.friend-d.com 朋友丁"}, Rows(f.ListView1, False))
 
-        ' A second run, with inner pages left out, is paused at its first row: it must wait.
+        ' A second run, with inner pages left out, is paused before its first row: it must wait.
         f.CheckBox2.Checked = True
-        Dim pause As New Timer With {.Interval = 1}
-        AddHandler pause.Tick, Sub()
-                                   pause.Stop()
-                                   f.Button1.PerformClick()
-                               End Sub
-        pause.Start()
-        Threading.Thread.Sleep(50)
-        f.Button1.PerformClick()
-        Dim sw As Stopwatch = Stopwatch.StartNew()
-        WaitFor(Function() sw.ElapsedMilliseconds > 500)
+        StartAndPause(f)
         Assert.AreEqual(1, Messages.Count)
         Assert.AreEqual("开始提取", f.Button1.Text)
         f.Button1.PerformClick()
@@ -82,6 +102,15 @@ Public Class WebTests
         WaitFor(Function() Messages.Count = 1)
         Assert.AreEqual({"提取完毕!"}, Messages)
         Assert.AreEqual({"blog.mysite.com ok", "friend-e.cn/friends.html no", "www.friend-a.com ok", "www.friend-c.org/news ok", "www.friend-d.com ok"}, Rows(f.ListView1, True))
+
+        ' A second run, paused before its listing is read, must wait; started for another site,
+        ' it checks the links back to that site.
+        StartAndPause(f)
+        Assert.AreEqual(1, Messages.Count)
+        f.ComboBox1.Text = "www.other.com"
+        f.Button1.PerformClick()
+        WaitFor(Function() Messages.Count = 2)
+        Assert.AreEqual({"friend-b.net ok"}, Rows(f.ListView1, True))
     End Sub
 
     <Test>
