@@ -93,6 +93,18 @@ Public Class WebTests
         f.Button1.PerformClick()
         WaitFor(Function() Messages.Count = 2)
         Assert.AreEqual({"blog.mysite.com 我的博客", "www.friend-a.com 朋友甲", "www.friend-d.com 朋友丁"}, Rows(f.ListView1, False).Distinct())
+
+        ' A third run, paused on the second page and then started for another site, reads that
+        ' site's listing from its first page.
+        f.CheckBox2.Checked = False
+        Dim stub As Net.IWebProxy = Net.WebRequest.DefaultWebProxy
+        Net.WebRequest.DefaultWebProxy = New Watch With {.Stub = stub, .OnAsk = Sub(u) If u.Query.EndsWith("&b=3") Then f.BeginInvoke(New MethodInvoker(AddressOf f.Button1.PerformClick))}
+        f.Button1.PerformClick()
+        Net.WebRequest.DefaultWebProxy = stub
+        f.ComboBox1.Text = "www.other.com"
+        f.Button1.PerformClick()
+        WaitFor(Function() Messages.Count = 3)
+        Assert.AreEqual({"friend-b.net 朋友乙"}, Rows(f.ListView1, False))
     End Sub
 
     <Test>
@@ -133,5 +145,23 @@ Public Class WebTests
         Assert.AreEqual(0, f.ListView1.Items.Count)
         Assert.AreEqual("开始提取", f.Button1.Text)
     End Sub
+
+    ''' <summary>The stand-in's proxy, which hands each address it is asked for to OnAsk first.</summary>
+    Private Class Watch
+        Implements Net.IWebProxy
+        Public Stub As Net.IWebProxy
+        Public OnAsk As Action(Of Uri)
+
+        Public Function GetProxy(ByVal u As Uri) As Uri Implements Net.IWebProxy.GetProxy
+            OnAsk(u)
+            Return Stub.GetProxy(u)
+        End Function
+
+        Public Function IsBypassed(ByVal u As Uri) As Boolean Implements Net.IWebProxy.IsBypassed
+            Return False
+        End Function
+
+        Public Property Credentials As Net.ICredentials Implements Net.IWebProxy.Credentials
+    End Class
 
 End Class
