@@ -1,5 +1,5 @@
 ''' <summary>
-''' The start, and the list and database jobs of AddLink.
+''' The start, and the list and database buttons of AddLink.
 ''' </summary>
 <TestFixture>
 Public Class ProgramTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The extraction jobs of AddLink, on the sample sites that the web stand-in serves.
+''' The extraction runs of AddLink, on the sample sites that the web stand-in serves.
 ''' </summary>
 <TestFixture>
 Public Class WebTests
